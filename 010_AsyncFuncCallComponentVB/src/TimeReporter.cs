@@ -1,0 +1,28 @@
+using System;
+
+namespace AsyncFuncCallComponentVB
+{
+    public class TimeReporter
+    {
+        public TimeReporter()
+        {
+        }
+
+        public string GetTime(bool ShowSeconds)
+        {
+            bool b = true;
+            // Blocks the calling thread for five seconds on every call; call asynchronously to
+            // keep a UI responsive.
+            System.Threading.Thread.Sleep(5000);
+            if (ShowSeconds == b)
+            {
+                // Time is read after the delay, so the result reflects return time, not call time.
+                return DateTime.Now.ToLongTimeString();
+            }
+            else
+            {
+                return DateTime.Now.ToShortTimeString();
+            }
+        }
+    }
+}

@@ -1,0 +1,28 @@
+using System;
+
+namespace SharedAssemblyComponentVB
+
+{
+	public class ComponentTimeReporter
+	{
+		public ComponentTimeReporter()
+		{
+		}
+
+		public string GetTime(bool ShowSeconds)
+		{
+			// GetExecutingAssembly resolves to whichever installed copy the caller bound to, so
+			// output identifies that version.
+			System.Reflection.AssemblyName assemblyname=System.Reflection.Assembly.GetExecutingAssembly().GetName();
+			if(ShowSeconds == true) 
+			{
+			return("Shared example component version "+assemblyname.Version.ToString()+" Time is:"+DateTime.Now.ToLongTimeString()); 
+			}
+			else
+			{
+			// ToShortTimeString omits seconds, per current culture.
+			return("Shared example component version "+assemblyname.Version.ToString()+" Time is:"+DateTime.Now.ToShortTimeString());
+			}
+		}
+	}
+}
