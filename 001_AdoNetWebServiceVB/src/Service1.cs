@@ -30,6 +30,7 @@ public partial class Service1 : WebService
     /**
     * This method retrieves the Authors DataSet
     **/
+    [WebMethod]
     public DataSet GetAuthors()
     {
         string DSN = "server=(local);uid=sa;pwd='';database=pubs";
@@ -47,6 +48,7 @@ public partial class Service1 : WebService
     /**
     * This method Update the Authors DataSet
            */
+    [WebMethod]
     public int UpdateAuthors(DataSet ChangedItemsDS)
     {
         string DSN = "server=(local);uid=sa;pwd='';database=pubs";

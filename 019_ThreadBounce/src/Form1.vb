@@ -23,13 +23,13 @@ Partial Public Class Form1
     End Sub
 
     '*****fields/member variables*****
-    Private ThreadHolder() As CBounceThreadHolder
+    Private ThreadHolder(7) As BounceThreadHolder
     ''' <summary>
     ''' Valid values are 0 to 7, matching the ThreadHolder slots and RadioButton1 to RadioButton8.
     ''' The default of 0 agrees with RadioButton1 being checked in the designer.
     ''' </summary>
     Private SelectedThreadHolderIndex As Integer
-    Private rand As Random
+    Private rand As New Random
     Private LoadFinished As Object
     Private Mutex As Mutex
     Private ManualEvent As ManualResetEvent
@@ -49,16 +49,16 @@ Partial Public Class Form1
 
 
         'initialize the collection of thread holders
-        ThreadHolder(0) = New CBounceThreadHolder("Black", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
+        ThreadHolder(0) = New BounceThreadHolder("Black", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
         ' Random.Next(0, n) returns 0 to n-1, so with the designer's 624 x 589 client area x
         ' ranges over 0..623 and y over 0..588. Slot order must match the radio button colours.
-        ThreadHolder(1) = New CBounceThreadHolder("Red", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
-        ThreadHolder(2) = New CBounceThreadHolder("Green", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
-        ThreadHolder(3) = New CBounceThreadHolder("Blue", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
-        ThreadHolder(4) = New CBounceThreadHolder("Magenta", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
-        ThreadHolder(5) = New CBounceThreadHolder("Cyan", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
-        ThreadHolder(6) = New CBounceThreadHolder("Yellow", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
-        ThreadHolder(7) = New CBounceThreadHolder("White", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
+        ThreadHolder(1) = New BounceThreadHolder("Red", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
+        ThreadHolder(2) = New BounceThreadHolder("Green", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
+        ThreadHolder(3) = New BounceThreadHolder("Blue", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
+        ThreadHolder(4) = New BounceThreadHolder("Magenta", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
+        ThreadHolder(5) = New BounceThreadHolder("Cyan", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
+        ThreadHolder(6) = New BounceThreadHolder("Yellow", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
+        ThreadHolder(7) = New BounceThreadHolder("White", GroupBox1, rand.Next(0, Me.ClientSize.Width), rand.Next(0, Me.ClientSize.Height))
 
         ' Set only after all eight slots are filled, so UpdateThreadControls never reads an empty
         ' slot.

@@ -13,6 +13,8 @@ namespace SharedAssemblyComponentVB
 		{
 			// The version comes from the assembly running this code, not the caller, so each
 			// side-by-side copy reports its own number.
+			// GetExecutingAssembly resolves to whichever installed copy the caller bound to, so
+			// output identifies that version.
 			System.Reflection.AssemblyName assemblyname=System.Reflection.Assembly.GetExecutingAssembly().GetName();
 			if(ShowSeconds == true) 
 			{
@@ -21,6 +23,7 @@ namespace SharedAssemblyComponentVB
 			}
 			else
 			{
+			// ToShortTimeString omits seconds, per current culture.
 			return("Shared example component version "+assemblyname.Version.ToString()+" Time is:"+DateTime.Now.ToShortTimeString());
 			}
 		}

@@ -1,0 +1,12 @@
+namespace AdoNetWebServiceVB
+{
+public partial class Global
+{
+    private System.ComponentModel.IContainer components = null;
+
+    private void InitializeComponent()
+    {
+        this.components = new System.ComponentModel.Container();
+    }
+}
+}
