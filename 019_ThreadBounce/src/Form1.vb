@@ -18,7 +18,6 @@ Partial Public Class Form1
     ''' </summary>
     <STAThread()> _
     Public Shared Sub Main()
-        Thread.CurrentThread.ApartmentState = ApartmentState.STA
         Application.Run(New Form1)
     End Sub
 

@@ -12,7 +12,6 @@ Public Class LauncherForm
     ''' </summary>
     <STAThread()> _
     Public Shared Sub Main()
-        System.Threading.Thread.CurrentThread.ApartmentState = Threading.ApartmentState.STA
 
         ' Blocks here running the message loop until the window closes; the window shown is Form1,
         ' not LauncherForm.

@@ -18,8 +18,12 @@ namespace Tests
             .GetType("System.Windows.Forms.MessageBox+MessageBoxForm")
             .GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
 
-        /// <summary>Runs the action, answering each box; returns "caption|text" of each box in order.</summary>
-        public static List<string> Answer(Action action, DialogResult answer = DialogResult.OK)
+        /// <summary>
+        /// Runs the action, answering each modal window (a message box or a dialog, which
+        /// choose may set first) on its own thread, then waits until at least wait windows were
+        /// answered. Returns "caption|text" of each in order.
+        /// </summary>
+        public static List<string> Answer(Action action, DialogResult answer = DialogResult.OK, int wait = 0, Action<Form> choose = null)
         {
             CultureInfo.CurrentCulture = CultureInfo.InvariantCulture;
             var seen = new List<string>();
@@ -29,17 +33,21 @@ namespace Tests
                 Form[] open;
                 try { open = Application.OpenForms.Cast<Form>().ToArray(); }
                 catch (InvalidOperationException) { return; }
-                foreach (Form f in open.Where(f => f.GetType() == MessageText.DeclaringType && f.IsHandleCreated))
+                foreach (Form f in open.Where(f => f.Modal && f.IsHandleCreated))
                     lock (seen)
                         if (answered.Add(f))
                         {
-                            seen.Add(f.Text + "|" + MessageText.GetValue(f));
-                            f.BeginInvoke(new MethodInvoker(() => f.DialogResult = answer));
+                            seen.Add(f.Text + "|" + (f.GetType() == MessageText.DeclaringType ? MessageText.GetValue(f) : ""));
+                            f.BeginInvoke(new MethodInvoker(() => { choose?.Invoke(f); f.DialogResult = answer; }));
                         }
             }, null, 50, 50))
+            {
                 action();
-            lock (seen)
-                return seen.ToList();
+                for (int i = 0; i < 200 && seen.Count < wait; i++)
+                    Thread.Sleep(50);
+                lock (seen)
+                    return seen.ToList();
+            }
         }
 
         /// <summary>What the action writes to the console.</summary>
