@@ -5,7 +5,7 @@ using System.Web.Services;
 
 namespace SessionAndExceptionDemoServiceVB
 {
-    [WebService(Namespace = "http://demo-services.example/")]
+    [WebService(Namespace = "http://www.sampleco.example/")]
     public class Service1 : System.Web.Services.WebService
     {
         private System.ComponentModel.IContainer components;

@@ -3,7 +3,7 @@ Imports System.Web.Services.Protocols
 
 Namespace SessionAndExceptionDemoClientVB
 
-    Module App
+    Public Module App
 
         ''' <summary>
         ''' Calls the operations named on the command line, in order, on one proxy, and prints

@@ -1,0 +1,1 @@
+<%@ WebService Class="AdoNetWebServiceVB.Service1" %>

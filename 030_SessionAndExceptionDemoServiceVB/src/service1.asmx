@@ -1,0 +1,1 @@
+<%@ WebService Class="SessionAndExceptionDemoServiceVB.Service1" %>
