@@ -1,7 +1,8 @@
 #!/usr/bin/env bash
 # Serves the web parts on http://localhost/: ./host.sh starts (after ending what an earlier call
 # started) and returns when every part answers; ./host.sh stop ends what it started.
-# Mono's FastCGI server holds the applications; nginx on port 80 passes requests to it.
+# Mono's FastCGI server holds the applications; nginx on port 80 passes requests to it; the
+# SQL Server stand-in (stubs/SqlServer) starts first.
 cd "$(dirname "$0")" || exit 1
 top=$PWD run=$PWD/.host
 stop() {
@@ -13,6 +14,10 @@ stop() {
 stop
 [ "$1" = stop ] && exit 0
 mkdir -p "$run"
+# The SQL Server stand-in that 001 reaches as "server=(local)".
+dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll > "$run/sqlserver.log" 2>&1 &
+echo $! > "$run/sqlserver.pid"
+for i in $(seq 60); do (echo > /dev/tcp/127.0.0.1/1433) 2>/dev/null && break; sleep 0.5; done
 apps=/adonetwebservicevb:$top/001_AdoNetWebServiceVB/src
 apps+=,/secureenoughwebservicevb:$top/020_SecureEnoughWebServiceVB/src
 apps+=,/validatorcontrolvb:$top/026_ValidatorControlVB/src
