@@ -121,15 +121,20 @@ internal sealed class Session(Stream stream, SqliteConnection db)
         string procedure = nameLength == 0xFFFF ? (rpc.UInt16() == 10 ? "sp_executesql" : "?") : rpc.Unicode(nameLength);
         rpc.UInt16();
         var parameters = new List<(string Name, object Value)>();
-        while (!rpc.End)
+        try
         {
-            string name = rpc.Unicode(rpc.Byte());
-            rpc.Byte();
-            parameters.Add((name, rpc.Value()));
+            while (!rpc.End)
+            {
+                string name = rpc.Unicode(rpc.Byte());
+                rpc.Byte();
+                parameters.Add((name, rpc.Value()));
+            }
+            if (!procedure.EndsWith("sp_executesql", StringComparison.OrdinalIgnoreCase) || parameters.Count == 0)
+                throw new NotSupportedException($"Could not find stored procedure '{procedure}'.");
         }
-        if (!procedure.EndsWith("sp_executesql", StringComparison.OrdinalIgnoreCase) || parameters.Count == 0)
+        catch (NotSupportedException e)
         {
-            Error($"Could not find stored procedure '{procedure}'.");
+            Error(e.Message);
             Done(0xFE, 0x02, 0);
             return;
         }
