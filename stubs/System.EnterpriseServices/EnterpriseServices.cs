@@ -1,17 +1,46 @@
 // Stand-in for COM+ (System.EnterpriseServices): COM+ is not on this machine and Mono's
 // ContextUtil throws NotImplementedException. Only what 006 and 031 use is here. A transaction
-// is one Guid; a vote ends it, the next read of TransactionId begins a new one.
+// is one Guid; a vote ends it, the next read of TransactionId begins a new one. A class marked
+// [Transaction] gets its own context, whose sink makes the vote of an [AutoComplete] method:
+// SetComplete when it returns, SetAbort when it throws.
 using System;
+using System.Runtime.Remoting.Contexts;
+using System.Runtime.Remoting.Messaging;
 
 namespace System.EnterpriseServices
 {
     public enum TransactionOption { Disabled, NotSupported, Supported, Required, RequiresNew }
 
     [AttributeUsage(AttributeTargets.Class)]
-    public sealed class TransactionAttribute : Attribute
+    public sealed class TransactionAttribute : ContextAttribute, IContributeObjectSink
     {
-        public TransactionAttribute(TransactionOption val) => Value = val;
+        public TransactionAttribute(TransactionOption val) : base("Transaction") => Value = val;
         public TransactionOption Value { get; }
+
+        public override bool IsContextOK(Context ctx, System.Runtime.Remoting.Activation.IConstructionCallMessage msg) => false;
+
+        public IMessageSink GetObjectSink(MarshalByRefObject obj, IMessageSink nextSink) => new AutoCompleteSink(nextSink);
+
+        private sealed class AutoCompleteSink : IMessageSink
+        {
+            public AutoCompleteSink(IMessageSink next) => NextSink = next;
+            public IMessageSink NextSink { get; }
+
+            public IMessage SyncProcessMessage(IMessage msg)
+            {
+                var ret = NextSink.SyncProcessMessage(msg);
+                if (msg is IMethodMessage call && call.MethodBase.IsDefined(typeof(AutoCompleteAttribute), true))
+                {
+                    if (((IMethodReturnMessage)ret).Exception == null)
+                        ContextUtil.SetComplete();
+                    else
+                        ContextUtil.SetAbort();
+                }
+                return ret;
+            }
+
+            public IMessageCtrl AsyncProcessMessage(IMessage msg, IMessageSink replySink) => NextSink.AsyncProcessMessage(msg, replySink);
+        }
     }
 
     [AttributeUsage(AttributeTargets.Method)]
@@ -19,7 +48,7 @@ namespace System.EnterpriseServices
     {
     }
 
-    public abstract class ServicedComponent : MarshalByRefObject, IDisposable
+    public abstract class ServicedComponent : ContextBoundObject, IDisposable
     {
         public void Dispose() { }
     }
