@@ -21,7 +21,7 @@ namespace Tests
         /// <summary>
         /// Runs the action, answering each modal window (a message box or a dialog, which
         /// choose may set first) on its own thread, then waits until at least wait windows were
-        /// answered. Returns "caption|text" of each in order.
+        /// answered and closed. Returns "caption|text" of each in order.
         /// </summary>
         public static List<string> Answer(Action action, DialogResult answer = DialogResult.OK, int wait = 0, Action<Form> choose = null)
         {
@@ -42,8 +42,9 @@ namespace Tests
                         }
             }, null, 50, 50))
             {
+                bool StillOpen() { lock (seen) return answered.Any(f => f.Visible); }
                 action();
-                for (int i = 0; i < 200 && seen.Count < wait; i++)
+                for (int i = 0; i < 200 && (seen.Count < wait || StillOpen()); i++)
                     Thread.Sleep(50);
                 lock (seen)
                     return seen.ToList();

@@ -114,7 +114,6 @@ Public Class ThreadBounceTests
         Assert.Throws(Of ThreadStateException)(Sub() C(form, "Button7").PerformClick())
         Dim boxes = Click(form, "Button5", 2)
         Assert.Equal("|Finally handler in thread Green", boxes(1))
-        Thread.Sleep(500) ' the box is seen before its answer lets the thread end
         Assert.StartsWith("Status = Stopped", Status(form, "RadioButton3"))
         C(form, "RadioButton2").Checked = True
         Assert.Equal("Normal", SetPriority(form, "Above Normal", DialogResult.OK))
@@ -125,7 +124,6 @@ Public Class ThreadBounceTests
         Click(form, "Button6")
         Click(form, "Button8")
         Assert.Equal({"|Finally handler in thread Red"}, Click(form, "Button10", 1))
-        Thread.Sleep(500)
         Assert.Equal("Status = Stopped, Priority = AboveNormal", Status(form, "RadioButton2"))
         form.Close()
     End Sub
