@@ -32,7 +32,14 @@ Public Class Form1
     End Sub
 
     Public Sub OperationCompleted(ByVal ar As System.IAsyncResult)
-        Dim result As String = bar.EndGetTime(ar)
+        Dim result As String
+        ' An exception left on this worker thread would end the program, so a failed call shows
+        ' its message in the label instead.
+        Try
+            result = bar.EndGetTime(ar)
+        Catch ex As Exception
+            result = ex.Message
+        End Try
         ' The callback runs on a worker thread, and controls must be updated on the UI thread.
         If Label1.InvokeRequired Then
             Label1.Invoke(New MethodInvoker(Sub() Label1.Text = result))

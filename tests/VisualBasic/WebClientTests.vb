@@ -33,13 +33,26 @@ Public Class WebClientTests
         ThreadBounceTests.C(form, "CheckBox1").Checked = False
         label.Text = ""
         ThreadBounceTests.C(form, "Button2").PerformClick()
+        Assert.Matches("^\d\d:\d\d$", Answered(label))
+        ' An unreachable service: the failed asynchronous call is shown, the program goes on.
+        Dim bar = GetType(SimplestProxyClientVB.Form1).GetField("bar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim down = Activator.CreateInstance(bar.FieldType)
+        down.Url = "http://localhost:1/"
+        bar.SetValue(form, down)
+        label.Text = ""
+        down.BeginGetTime(False, New AsyncCallback(AddressOf form.OperationCompleted), Nothing)
+        Assert.Contains("Connection refused", Answered(label))
+        form.Close()
+    End Sub
+
+    ' Waits for the asynchronous answer to reach the label.
+    Private Shared Function Answered(ByVal label As Label) As String
         For i = 1 To 100
             If label.Text <> "" Then Exit For
             Application.DoEvents()
             Thread.Sleep(50)
         Next
-        Assert.Matches("^\d\d:\d\d$", label.Text)
-        form.Close()
-    End Sub
+        Return label.Text
+    End Function
 
 End Class
