@@ -1,4 +1,5 @@
 using System.ComponentModel;
+using System.Configuration;
 using System.Data;
 using System.Web;
 using System.Web.SessionState;
@@ -33,7 +34,7 @@ public partial class Service1 : WebService
     [WebMethod]
     public DataSet GetAuthors()
     {
-        string DSN = "server=(local);uid=sa;pwd='';database=pubs";
+        string DSN = ConfigurationManager.ConnectionStrings["pubs"].ConnectionString;
         SqlConnection myConnection;
         myConnection = new SqlConnection(DSN);
         SqlDataAdapter myAdapter;
@@ -51,7 +52,7 @@ public partial class Service1 : WebService
     [WebMethod]
     public int UpdateAuthors(DataSet ChangedItemsDS)
     {
-        string DSN = "server=(local);uid=sa;pwd='';database=pubs";
+        string DSN = ConfigurationManager.ConnectionStrings["pubs"].ConnectionString;
         SqlConnection myConnection;
         myConnection = new SqlConnection(DSN);
         SqlDataAdapter myAdapter;
