@@ -20,11 +20,11 @@ Public Class BounceThreadHolder
     Public Sub Bounce()
 
         Dim n As Boolean = True
+        ' Holds the current drawing information for the method
+        Dim g As Graphics
 
         Try
 
-            ' Holds the current drawing information for the method
-            Dim g As Graphics
             g = Graphics.FromHwnd(m_ControlToDrawOn.Handle)
 
             ' Hold the current boundary values for our thread
@@ -103,6 +103,7 @@ Public Class BounceThreadHolder
             ' This runs on both exits: the Return taken when DieNicely is set, and an abort that
             ' is not reset.
             System.Windows.Forms.MessageBox.Show("Finally handler in thread " & m_Thread.Name)
+            If g IsNot Nothing Then g.Dispose()
 
         End Try
 

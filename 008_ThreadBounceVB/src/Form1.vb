@@ -101,8 +101,8 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' A Thread can be started only once; a second Start throws ThreadStateException.
-        SelectedThreadHolder.Thread.Start()
+        ' A Thread can be started only once, so a thread that has already started is left as it is.
+        If (SelectedThreadHolder.Thread.ThreadState And ThreadState.Unstarted) <> 0 Then SelectedThreadHolder.Thread.Start()
         UpdateThreadControls()
     End Sub
 
@@ -174,6 +174,8 @@ Public Class Form1
                 SelectedThreadHolder.Thread.Priority = ThreadPriority.Lowest
             End If
         End If
+        ' A form shown with ShowDialog is not disposed when it closes.
+        f.Dispose()
         UpdateThreadControls()
 
     End Sub

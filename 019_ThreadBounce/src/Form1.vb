@@ -224,9 +224,9 @@ Partial Public Class Form1
 
     'start the thread of the current thread holder
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' A Thread can be started only once; a second Start, including after Abort, throws
-        ' ThreadStateException.
-        ThreadHolder(SelectedThreadHolderIndex).Thread.Start()
+        ' A Thread can be started only once, so a thread that has already started, or ended
+        ' after Abort, is left as it is.
+        If (ThreadHolder(SelectedThreadHolderIndex).Thread.ThreadState And ThreadState.Unstarted) <> 0 Then ThreadHolder(SelectedThreadHolderIndex).Thread.Start()
     End Sub
 
     'suspend the thread of the current thread holder
@@ -283,7 +283,9 @@ Partial Public Class Form1
     'WARNING: DON'T DO THIS!!!!: Will allow the thread to live after an (attempted) abort
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
 
-        Thread.ResetAbort()
+        ' ResetAbort acts only on the thread being aborted, so the selected thread calls it
+        ' itself when it catches the abort.
+        ThreadHolder(SelectedThreadHolderIndex).CallResetAbort = True
 
     End Sub
 
@@ -351,6 +353,8 @@ Partial Public Class Form1
 
         End If
 
+        ' A form shown with ShowDialog is not disposed when it closes.
+        frmSetPriority.Dispose()
 
     End Sub
 

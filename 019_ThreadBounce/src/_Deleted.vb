@@ -64,6 +64,7 @@ Public Class CBounceThreadHolder
             ' errors.
             MessageBox.Show("Finally handler in thread " & m_Thread.Name)
             'Do any cleanup here...this handler always runs
+            If g IsNot Nothing Then g.Dispose()
 
         End Try
 

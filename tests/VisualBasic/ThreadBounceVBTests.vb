@@ -45,6 +45,9 @@ Public Class ThreadBounceTests
         Assert.Equal("Status = Unstarted, Priority = Normal", C(form, "Label1").Text)
         Click(form, "Button1")
         Assert.Equal("Status = Running, Priority = Normal", C(form, "Label1").Text)
+        ' A second Start leaves the running thread as it is.
+        Click(form, "Button1")
+        Assert.Equal("Status = Running, Priority = Normal", C(form, "Label1").Text)
         Click(form, "Button2")
         Assert.Equal("Status = Suspended, Priority = Normal", C(form, "Label1").Text)
         Click(form, "Button3")
@@ -110,15 +113,22 @@ Public Class ThreadBounceTests
         Click(form, "Button4")
         Thread.Sleep(200)
         Assert.Equal("Status = WaitSleepJoin, Priority = Normal", Status(form, "RadioButton3"))
-        ' ResetAbort runs on the window's own thread, where no abort is pending.
-        Assert.Throws(Of ThreadStateException)(Sub() C(form, "Button7").PerformClick())
         Dim boxes = Click(form, "Button5", 2)
         Assert.Equal("|Finally handler in thread Green", boxes(1))
+        Assert.StartsWith("Status = Stopped", Status(form, "RadioButton3"))
+        ' An ended thread is not started again.
+        Click(form, "Button1")
         Assert.StartsWith("Status = Stopped", Status(form, "RadioButton3"))
         C(form, "RadioButton2").Checked = True
         Assert.Equal("Normal", SetPriority(form, "Above Normal", DialogResult.OK))
         Assert.Equal("Above Normal", SetPriority(form, "Lowest", DialogResult.Cancel))
         Click(form, "Button1")
+        Thread.Sleep(200)
+        ' After ResetAbort the selected thread lives on through an Abort.
+        Click(form, "Button7")
+        Assert.StartsWith("|Thread function caught exception", Click(form, "Button5", 1).Single())
+        Thread.Sleep(200)
+        Assert.Equal("Status = Running, Priority = AboveNormal", Status(form, "RadioButton2"))
         Click(form, "Button2")
         Click(form, "Button3")
         Click(form, "Button6")
