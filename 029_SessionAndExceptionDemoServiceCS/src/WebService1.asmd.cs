@@ -79,7 +79,9 @@ namespace SessionAndExceptionDemoServiceCS
             //obtain a reference to the application object.
             object applicationHitCount;
             // Application state is one store shared by every caller and session of this
-            // application, so all clients raise the same counter.
+            // application, so all clients raise the same counter; the lock keeps concurrent
+            // callers from losing each other's increments.
+            Application.Lock();
             applicationHitCount = Application["ApplicationHitCount"];
 
             // A missing entry means no caller has hit the counter since the application started,
@@ -88,6 +90,7 @@ namespace SessionAndExceptionDemoServiceCS
             {
                 //no application object existed so create a new one and return its value.
                 Application["ApplicationHitCount"]="1";
+                Application.UnLock();
                 return "1";
             }
             else
@@ -97,6 +100,7 @@ namespace SessionAndExceptionDemoServiceCS
                 added = System.Convert.ToInt32(applicationHitCount);
                 added ++;
                 Application["ApplicationHitCount"] = added.ToString();
+                Application.UnLock();
 
                 //return the newly incremented value of the ApplicationHitCount
                 return added.ToString();

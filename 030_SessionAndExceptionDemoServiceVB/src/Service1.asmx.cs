@@ -58,21 +58,25 @@ namespace SessionAndExceptionDemoServiceVB
 
         /// <summary>
         /// This uses Application state rather than Session, so one counter is shared by every
-        /// caller until the application restarts.
+        /// caller until the application restarts. The lock keeps concurrent callers from losing
+        /// each other's increments.
         /// </summary>
         [WebMethod()]
         public object IncrementAndReturnApplicationHitCount()
         {
+            Application.Lock();
             object hitCount = Application["ApplicationHitCount"];
             if ((hitCount == null))
             {
                 Application["ApplicationHitCount"] = "1";
+                Application.UnLock();
                 return "1";
             }
             else
             {
                 int numericHitCount = checked(Convert.ToInt32(hitCount) + 1);
                 Application["ApplicationHitCount"] = numericHitCount.ToString();
+                Application.UnLock();
                 return numericHitCount.ToString();
             }
         }
