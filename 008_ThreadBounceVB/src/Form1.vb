@@ -117,7 +117,9 @@ Public Class Form1
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        SelectedThreadHolder.SleepInterval = Me.TextBox1.Text
+        ' Converted here, so text that is no number fails on this click, not on every step of
+        ' the thread.
+        SelectedThreadHolder.SleepInterval = CInt(Me.TextBox1.Text)
         UpdateThreadControls()
     End Sub
 

@@ -261,7 +261,9 @@ Partial Public Class Form1
 
     'change sleep interval of current thread holder
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        ThreadHolder(SelectedThreadHolderIndex).SleepInterval = CStr(TextBox1.Text)
+        ' Converted here, so text that is no number fails on this click, not on every step of
+        ' the thread.
+        ThreadHolder(SelectedThreadHolderIndex).SleepInterval = CInt(TextBox1.Text)
     End Sub
 
     'kill the thread of the current thread holder irreversibly

@@ -109,6 +109,8 @@ Public Class ThreadBounceTests
         C(form, "RadioButton3").Checked = True
         Click(form, "Button1")
         Assert.Equal("Status = Unstarted, Priority = Normal", C(form, "Label1").Text)
+        ' The box's own text is no number: the click fails, the thread goes on.
+        Assert.Throws(Of InvalidCastException)(Sub() C(form, "Button4").PerformClick())
         C(form, "TextBox1").Text = "3000"
         Click(form, "Button4")
         Thread.Sleep(200)
