@@ -19,7 +19,6 @@ Public Class BounceThreadHolder
 
     Public Sub Bounce()
 
-        Dim n As Boolean = True
         ' Holds the current drawing information for the method
         Dim g As Graphics
 
@@ -72,7 +71,7 @@ Public Class BounceThreadHolder
                     ' (and desired) way to end our thread and exit the
                     ' function
 
-                    If DieNicely = n Then
+                    If DieNicely = True Then
                         Return
                     Else
 
@@ -91,7 +90,7 @@ Public Class BounceThreadHolder
                     ' Without ResetAbort, the abort is raised again at the end of this Catch and
                     ' the thread ends. With it, the loop keeps running.
                     If ex.GetType() Is GetType(ThreadAbortException) Then
-                        If CallResetAbort = n Then System.Threading.Thread.ResetAbort()
+                        If CallResetAbort = True Then System.Threading.Thread.ResetAbort()
                     End If
 
                 End Try

@@ -10,11 +10,10 @@ namespace AsyncFuncCallComponentVB
 
         public string GetTime(bool ShowSeconds)
         {
-            bool b = true;
             // Blocks the calling thread for five seconds on every call; call asynchronously to
             // keep a UI responsive.
             System.Threading.Thread.Sleep(5000);
-            if (ShowSeconds == b)
+            if (ShowSeconds)
             {
                 // Time is read after the delay, so the result reflects return time, not call time.
                 return DateTime.Now.ToLongTimeString();

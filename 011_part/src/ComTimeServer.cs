@@ -19,13 +19,12 @@ public class ComTimeServer
     //method1 to send time information to COM client
     public string GetTime(bool ShowSeconds)
     {
-        bool ComCheck = true;
         // The full assembly name (name, version, culture, public key token) is reported so the COM
         // caller can see which library answered.
         AssemblyName MyName = Assembly.GetExecutingAssembly().GetName();
         // True selects the long time format with seconds; false selects the short format, both
         // following the current culture.
-        if (ShowSeconds == ComCheck)
+        if (ShowSeconds)
             return (".NET server, assembly name =" + MyName.ToString() + " Time is:" + DateAndTime.Now.ToLongTimeString());
         else
             return (".NET server, assembly name =" + MyName.ToString() + " Time is:" + DateAndTime.Now.ToShortTimeString());

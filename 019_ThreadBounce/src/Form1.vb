@@ -299,9 +299,6 @@ Partial Public Class Form1
     'open form 2 and allow the priority of  the current thread to be changed
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
 
-        ' Always True, so each comparison below is equivalent to testing Checked alone.
-        Dim ConstBoolean As Boolean = True
-
         Dim frmSetPriority As Form2
 
         frmSetPriority = New Form2
@@ -327,27 +324,27 @@ Partial Public Class Form1
         If frmSetPriority.ShowDialog() = DialogResult.OK Then
 
             'set the new value
-            If frmSetPriority.RadioButton1.Checked = ConstBoolean Then
+            If frmSetPriority.RadioButton1.Checked = True Then
 
                 'set thread priority to highest
                 ThreadHolder(SelectedThreadHolderIndex).Thread.Priority = ThreadPriority.Highest
 
-            ElseIf frmSetPriority.RadioButton2.Checked = ConstBoolean Then
+            ElseIf frmSetPriority.RadioButton2.Checked = True Then
 
                 'set thread priority to above normal
                 ThreadHolder(SelectedThreadHolderIndex).Thread.Priority = ThreadPriority.AboveNormal
 
-            ElseIf frmSetPriority.RadioButton3.Checked = ConstBoolean Then
+            ElseIf frmSetPriority.RadioButton3.Checked = True Then
 
                 'set thread priority to normal
                 ThreadHolder(SelectedThreadHolderIndex).Thread.Priority = ThreadPriority.Normal
 
-            ElseIf frmSetPriority.RadioButton4.Checked = ConstBoolean Then
+            ElseIf frmSetPriority.RadioButton4.Checked = True Then
 
                 'set thread priority to below normal
                 ThreadHolder(SelectedThreadHolderIndex).Thread.Priority = ThreadPriority.BelowNormal
 
-            ElseIf frmSetPriority.RadioButton5.Checked = ConstBoolean Then
+            ElseIf frmSetPriority.RadioButton5.Checked = True Then
 
                 'set the thread priority to lowest
                 ThreadHolder(SelectedThreadHolderIndex).Thread.Priority = ThreadPriority.Lowest
