@@ -20,8 +20,7 @@ namespace TransactionComponentCS
 		{
 			if(MessageBox.Show("Click 'Yes' to commit transaction, 'No' to abort it", "AutoCompleteMethod, txid = " + ContextUtil.TransactionId.ToString(), MessageBoxButtons.YesNo) == System.Windows.Forms.DialogResult.No)
 			{
-				Exception e = new Exception("User clicked button to abort transaction");
-				throw(e);
+				throw new Exception("User clicked button to abort transaction");
 			}
 		}
 

@@ -42,9 +42,7 @@ namespace SecureEnoughWebServiceCS
 			}
 			else
 			{ // NO PASSWORD SUPPORTED - SHOW EXCEPTION OBJECT
-				System.Exception Starfish ;
-				Starfish = new System.Exception ( "Password must be blank" ) ;
-				throw ( Starfish ) ;
+				throw new System.Exception ( "Password must be blank" ) ;
 			}
 		}
 
@@ -68,9 +66,7 @@ namespace SecureEnoughWebServiceCS
 
 			if ( SessionTicket.Expired )
 			{
-				System.Exception Starfish ;
-				Starfish = new System.Exception ( "Expired" ) ;
-				throw ( Starfish ) ;
+				throw new System.Exception ( "Expired" ) ;
 			}
 
 			return ( SessionTicket.Name ) ;

@@ -85,8 +85,7 @@ namespace SessionAndExceptionDemoServiceVB
         public object CauseAnException()
         {
             Session["SessionHitCount"] = "0";
-            object x = null;
-            return x;
+            return null;
         }
     }
 }

@@ -24,8 +24,7 @@ namespace TransactionComponentVB
                 "AutoCompleteMethod, txid = " + ContextUtil.TransactionId.ToString(),
                 MessageBoxButtons.YesNo) == DialogResult.No)
             {
-                Exception e = new Exception("User clicked button to abort transaction");
-                throw e;
+                throw new Exception("User clicked button to abort transaction");
             }
         }
 
