@@ -161,9 +161,8 @@ Public Class Form1
             Case ThreadPriority.Lowest
                 f.RadioButton5.Checked = True
         End Select
-        Dim t = f.ShowDialog()
         ' Any other result leaves the priority unchanged.
-        If (t = DialogResult.OK) Then
+        If (f.ShowDialog() = DialogResult.OK) Then
             If (f.RadioButton1.Checked = True) Then
                 SelectedThreadHolder.Thread.Priority = ThreadPriority.Highest
             ElseIf (f.RadioButton2.Checked = True) Then
