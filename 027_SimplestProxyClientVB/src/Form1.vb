@@ -24,11 +24,11 @@ Public Class Form1
         Label1.Text = proxy.GetTime(CheckBox1.Checked)
     End Sub
 
-    Private bar As TimeService
+    Private asyncProxy As TimeService
     Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Held in a field so OperationCompleted can call EndGetTime on it.
-        bar = New TimeService
-        bar.BeginGetTime(CheckBox1.Checked, New System.AsyncCallback(AddressOf OperationCompleted), Nothing)
+        asyncProxy = New TimeService
+        asyncProxy.BeginGetTime(CheckBox1.Checked, New System.AsyncCallback(AddressOf OperationCompleted), Nothing)
     End Sub
 
     Public Sub OperationCompleted(ByVal ar As System.IAsyncResult)
@@ -36,7 +36,7 @@ Public Class Form1
         ' An exception left on this worker thread would end the program, so a failed call shows
         ' its message in the label instead.
         Try
-            result = bar.EndGetTime(ar)
+            result = asyncProxy.EndGetTime(ar)
         Catch ex As Exception
             result = ex.Message
         End Try

@@ -35,10 +35,10 @@ Public Class WebClientTests
         ThreadBounceTests.C(form, "Button2").PerformClick()
         Assert.Matches("^\d\d:\d\d$", Answered(label))
         ' An unreachable service: the failed asynchronous call is shown, the program goes on.
-        Dim bar = GetType(SimplestProxyClientVB.Form1).GetField("bar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Dim down = Activator.CreateInstance(bar.FieldType)
+        Dim field = GetType(SimplestProxyClientVB.Form1).GetField("asyncProxy", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim down = Activator.CreateInstance(field.FieldType)
         down.Url = "http://localhost:1/"
-        bar.SetValue(form, down)
+        field.SetValue(form, down)
         label.Text = ""
         down.BeginGetTime(False, New AsyncCallback(AddressOf form.OperationCompleted), Nothing)
         Assert.Contains("Connection refused", Answered(label))
