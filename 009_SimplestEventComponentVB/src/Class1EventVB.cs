@@ -14,14 +14,14 @@ namespace SimplestEventComponentVB
 				lock (this)
 				{
 					// Combine with a null field yields just the new handler.
-					SomethingHappenedEvent =  (SomethingHappenedEventHandler) System.Delegate.Combine(SomethingHappenedEvent, value);
+					SomethingHappenedEvent = (SomethingHappenedEventHandler) System.Delegate.Combine(SomethingHappenedEvent, value);
 				}
 			}
 			remove
 			{
 				lock (this)
 				{
-					SomethingHappenedEvent =  (SomethingHappenedEventHandler) System.Delegate.Remove(SomethingHappenedEvent, value);
+					SomethingHappenedEvent = (SomethingHappenedEventHandler) System.Delegate.Remove(SomethingHappenedEvent, value);
 				}
 			}
 		}
@@ -31,7 +31,7 @@ namespace SimplestEventComponentVB
 		/// </summary>
 		public void CauseComponentToFireEvent()
 		{
-			if ((SomethingHappenedEvent != null))
+			if (SomethingHappenedEvent != null)
 			{
 				SomethingHappenedEvent(DateAndTime.Now);
 			}

@@ -25,7 +25,7 @@ namespace SessionAndExceptionDemoServiceVB
         {
             if (disposing)
             {
-                if ((components != null))
+                if (components != null)
                     components.Dispose();
             }
             base.Dispose(disposing);
@@ -41,7 +41,7 @@ namespace SessionAndExceptionDemoServiceVB
             // The count is stored as a string, so it is parsed on each call. A missing entry
             // starts the count at 1.
             object hitCount = Session["SessionHitCount"];
-            if ((hitCount == null))
+            if (hitCount == null)
             {
                 Session["SessionHitCount"] = "1";
                 return "1";
@@ -66,7 +66,7 @@ namespace SessionAndExceptionDemoServiceVB
         {
             Application.Lock();
             object hitCount = Application["ApplicationHitCount"];
-            if ((hitCount == null))
+            if (hitCount == null)
             {
                 Application["ApplicationHitCount"] = "1";
                 Application.UnLock();
