@@ -8,7 +8,8 @@ public partial class Global : HttpApplication
 {
     public Global()
     {
-        InitializeComponent();	}
+        InitializeComponent();
+    }
 
     /// <summary>
     /// These handlers do nothing, so requests, sessions and errors follow the default ASP.NET

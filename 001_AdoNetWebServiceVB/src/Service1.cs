@@ -13,7 +13,8 @@ public partial class Service1 : WebService
     public Service1()
     {
         //CODEGEN: This call is required by the ASP.NET Web Services Designer
-        InitializeComponent();	}
+        InitializeComponent();
+    }
 
     //Web service Dispose method.
     protected override void Dispose(bool disposing)
